@@ -1,6 +1,5 @@
 ' The jobs of Form1, created and shown as the program does, against the stand-ins of stubs/ (run by test.sh).
 Imports System.Runtime.InteropServices
-Imports EasyIRecovery
 
 Public Class Form1Tests
     Implements IDisposable
@@ -31,19 +30,19 @@ Public Class Form1Tests
         If Directory.Exists(folder) Then Directory.Delete(folder, True)
     End Sub
 
-    ' Clicks the button and closes the message box that it opens; returns the box's caption, or Nothing.
-    Private Function ClickClosingBox(button As Button) As String
-        Dim caption As String = Nothing
+    ' Clicks the button and closes the message box that it opens; says whether one opened.
+    Private Function ClickClosingBox(button As Button) As Boolean
+        Dim shown = False
         Using timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each open As Form In Application.OpenForms
-                                           If open IsNot form Then caption = open.Text : open.Close() : Exit For
+                                           If open IsNot form Then shown = True : open.Close() : Exit For
                                        Next
                                    End Sub
             timer.Start()
             button.PerformClick()
         End Using
-        Return caption
+        Return shown
     End Function
 
     Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
@@ -116,7 +115,7 @@ Public Class Form1Tests
     Public Sub DownloadIntoAnExistingFolderShowsTheErrorAndFetchesNothing()
         Directory.CreateDirectory(folder)
 
-        Assert.NotNull(ClickClosingBox(form.Button4))
+        Assert.True(ClickClosingBox(form.Button4))
         Assert.Empty(Directory.GetFiles(folder))
         Assert.False(form.Button3.Enabled)
     End Sub
@@ -126,7 +125,7 @@ Public Class Form1Tests
         form.Button4.PerformClick()
         Directory.Delete(folder, True)
 
-        Assert.NotNull(ClickClosingBox(form.Button3))
+        Assert.True(ClickClosingBox(form.Button3))
         Assert.False(Directory.Exists(folder))
         Assert.Equal("Entra in Recovery", form.Button3.Text)
     End Sub
