@@ -127,10 +127,17 @@ Public Class Form1
         Else
             IO.Directory.CreateDirectory(percorsofile)
             Thread.Sleep(500)
-            downloadfile()
-            Button1.Enabled = True
-            Button4.Text = "Completato!"
-            Button3.Enabled = True
+            Try
+                downloadfile()
+                Button1.Enabled = True
+                Button4.Text = "Completato!"
+                Button3.Enabled = True
+            Catch ex As WebException
+                IO.Directory.Delete(percorsofile, True)
+                Button4.Text = "Download file essenziali"
+                Button4.Enabled = True
+                MsgBox("Errore durante il download, riprovare: " & ex.Message)
+            End Try
             Application.DoEvents()
         End If
     End Sub

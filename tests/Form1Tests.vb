@@ -121,6 +121,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub FailedDownloadShowsTheErrorRemovesTheFolderAndAllowsARetry()
+        Dim proxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:1")
+        Try
+            Assert.True(ClickClosingBox(form.Button4))
+        Finally
+            Net.WebRequest.DefaultWebProxy = proxy
+        End Try
+        Assert.False(Directory.Exists(folder))
+        Assert.False(form.Button3.Enabled)
+
+        form.Button4.PerformClick()
+        Assert.True(form.Button3.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub EnterWithoutTheFolderShowsItsMessageAndRunsNothing()
         form.Button4.PerformClick()
         Directory.Delete(folder, True)
