@@ -33,6 +33,8 @@ Public Class Form1
         'Controlla aggiornamenti
         If WebBrowser1.DocumentText = "2.5" Then
             MsgBox("Nessun nuovo aggiornamento")
+        ElseIf WebBrowser1.DocumentText = "" Then
+            MsgBox("Impossibile controllare gli aggiornamenti, riprovare più tardi")
         Else
             MsgBox("Nuovo aggiornamento! La versione nuova è la:" & WebBrowser1.DocumentText & " e la puoi scaricare da: http://sito.example")
         End If
