@@ -25,6 +25,7 @@ Public Class Form1
         ShellProcess.StandardInput.WriteLine("cd /d """ & percorsofile & """" & Convert.ToChar(13))
 
         ShellProcess.StandardInput.WriteLine("Exit.bat" & Convert.ToChar(13))
+        ShellProcess.StandardInput.Close()
         ShellProcess.CloseMainWindow()
         Button1.Text = "Completato!"
 
@@ -76,6 +77,7 @@ Public Class Form1
             ShellProcess.StandardInput.WriteLine("cd /d """ & percorsofile & """" & Convert.ToChar(13))
 
             ShellProcess.StandardInput.WriteLine("Enter.bat" & Convert.ToChar(13))
+            ShellProcess.StandardInput.Close()
             ShellProcess.CloseMainWindow()
             Button3.Text = "Completato!"
 
