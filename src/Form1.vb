@@ -22,9 +22,9 @@ Public Class Form1
         End With
         ShellProcess = Process.Start(shellObj)
 
-        ShellProcess.StandardInput.WriteLine("cd /d """ & percorsofile & """" & Convert.ToChar(13))
+        ShellProcess.StandardInput.WriteLine("cd /d """ & percorsofile & """" & vbCr)
 
-        ShellProcess.StandardInput.WriteLine("Exit.bat" & Convert.ToChar(13))
+        ShellProcess.StandardInput.WriteLine("Exit.bat" & vbCr)
         ShellProcess.StandardInput.Close()
         ShellProcess.CloseMainWindow()
         Button1.Text = "Completato!"
@@ -74,9 +74,9 @@ Public Class Form1
             End With
             ShellProcess = Process.Start(shellObj)
 
-            ShellProcess.StandardInput.WriteLine("cd /d """ & percorsofile & """" & Convert.ToChar(13))
+            ShellProcess.StandardInput.WriteLine("cd /d """ & percorsofile & """" & vbCr)
 
-            ShellProcess.StandardInput.WriteLine("Enter.bat" & Convert.ToChar(13))
+            ShellProcess.StandardInput.WriteLine("Enter.bat" & vbCr)
             ShellProcess.StandardInput.Close()
             ShellProcess.CloseMainWindow()
             Button3.Text = "Completato!"
