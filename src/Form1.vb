@@ -121,8 +121,8 @@ Public Class Form1
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ProgressBar1.Visible = True
-        ProgressBar1.Value = "0"
-        ProgressBar1.Maximum = "6"
+        ProgressBar1.Value = 0
+        ProgressBar1.Maximum = 6
         Button4.Enabled = False
         Button4.Text = "In Corso..."
         Application.DoEvents()
